@@ -94,18 +94,18 @@ Public Class Dutch_NOS
                 oMatches = oRegex.Matches(html.Substring(0, html.IndexOf(Chr(10), html.IndexOf(Chr(10)) + 1)))
 
                 For Each oMatch As Match In oMatches
-                    Dim nextsubpage As String = oMatch.Groups("cursubpage").Value
+                    Dim cursubpage As String = oMatch.Groups("cursubpage").Value
                     Dim maxsubpage As String = oMatch.Groups("totalsubpages").Value
 
-                    If nextsubpage.Equals(maxsubpage) Then
+                    If cursubpage.Equals(maxsubpage) Then
                         NextSubPage = 0
                     Else
                         ' "2/4" gives next 3 and previous 1, and "4/4" gives next 0. The last
                         ' match wins.
-                        NextSubPage = CDbl(nextsubpage) + 1
+                        NextSubPage = CDbl(cursubpage) + 1
                     End If
 
-                    PreviousSubPage = IIf(CInt(nextsubpage) > 1, CInt(nextsubpage) - 1, 0)
+                    PreviousSubPage = IIf(CInt(cursubpage) > 1, CInt(cursubpage) - 1, 0)
                 Next
 
                 ' This drops the final line, together with the line breaks around it, when the

@@ -65,7 +65,7 @@ Public Class Favorites
     Public Sub New()
         Dim strPath As String
 
-        strPath = System.IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        strPath = System.IO.Path.GetDirectoryName(New Uri(Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
         strFilename = strPath & "\Favorites.xml"
 
         lstFavorites = New List(Of Favorite)

@@ -109,21 +109,21 @@ Public Class Finish_YLE
                 oMatches = oRegex.Matches(html.Substring(0, html.IndexOf(Chr(10), html.IndexOf(Chr(10)) + 1)))
 
                 For Each oMatch As Match In oMatches
-                    Dim nextsubpage As String = oMatch.Groups("cursubpage").Value
+                    Dim cursubpage As String = oMatch.Groups("cursubpage").Value
                     Dim maxsubpage As String = oMatch.Groups("totalsubpages").Value
 
                     ' The comparison is textual. "2/4" gives next 3 and previous 1, "4/4"
                     ' gives next 0 and previous 3, and "1/1" leaves both at 0. When several
                     ' counters match, the last one wins.
-                    If nextsubpage.Equals(maxsubpage) Then
+                    If cursubpage.Equals(maxsubpage) Then
                         NextSubPage = 0
                     Else
                         ' The string operand is converted to a number, so "2" + 1 is 3, not
                         ' "21".
-                        NextSubPage = nextsubpage + 1
+                        NextSubPage = cursubpage + 1
                     End If
 
-                    PreviousSubPage = IIf(CInt(nextsubpage) > 1, CInt(nextsubpage) - 1, 0)
+                    PreviousSubPage = IIf(CInt(cursubpage) > 1, CInt(cursubpage) - 1, 0)
                 Next
 
                 ' Each entity becomes a single apostrophe, so it stays one column wide.

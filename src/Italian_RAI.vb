@@ -117,17 +117,17 @@ Public Class Italian_RAI
                 oMatches = oRegex.Matches(html.Substring(0, top))
 
                 For Each oMatch As Match In oMatches
-                    Dim nextsubpage As String = oMatch.Groups("cursubpage").Value
+                    Dim cursubpage As String = oMatch.Groups("cursubpage").Value
                     Dim maxsubpage As String = oMatch.Groups("totalsubpages").Value
 
-                    If nextsubpage.Equals(maxsubpage) Then
+                    If cursubpage.Equals(maxsubpage) Then
                         NextSubPage = 0
                     Else
                         ' The string is converted numerically, so "2" + 1 is 3.
-                        NextSubPage = nextsubpage + 1
+                        NextSubPage = cursubpage + 1
                     End If
 
-                    PreviousSubPage = IIf(CInt(nextsubpage) > 1, CInt(nextsubpage) - 1, 0)
+                    PreviousSubPage = IIf(CInt(cursubpage) > 1, CInt(cursubpage) - 1, 0)
                 Next
 
                 ' Each entity becomes one apostrophe, keeping it one column wide.

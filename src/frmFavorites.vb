@@ -17,10 +17,10 @@ Public Class frmFavorites
     ''' Lists all the favorites.
     ''' </summary>
     Private Sub ListFavorites()
-        Favorites.Sort()
+        modCommon.Favorites.Sort()
         lstFavorites.Items.Clear()
         Dim favorite As Favorites.Favorite
-        For Each favorite In Favorites.Collection
+        For Each favorite In modCommon.Favorites.Collection
             lstFavorites.Items.Add(favorite.ToString)
         Next
         ' Preselecting the first entry lets Ok work without a tap; an empty list keeps index -1,
@@ -47,7 +47,7 @@ Public Class frmFavorites
     Private Sub mnuRemoveFavorite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRemoveFavorite.Click
         ' The list row goes only after Favorites.Remove, given the displayed text, returns True,
         ' keeping list and collection in step.
-        If (lstFavorites.SelectedItem IsNot Nothing) AndAlso Favorites.Remove(lstFavorites.SelectedItem.ToString) Then
+        If (lstFavorites.SelectedItem IsNot Nothing) AndAlso modCommon.Favorites.Remove(lstFavorites.SelectedItem.ToString) Then
             lstFavorites.Items.RemoveAt(lstFavorites.SelectedIndex)
             If lstFavorites.Items.Count > 0 Then lstFavorites.SelectedIndex = 0
         End If
@@ -59,7 +59,7 @@ Public Class frmFavorites
             Dim favorite As New Favorites.Favorite()
             favorite.PageNr = CInt(frmAdd.txtPageNumber.Text)
             favorite.Name = frmAdd.txtDescription.Text
-            Favorites.Add(favorite)
+            modCommon.Favorites.Add(favorite)
             ListFavorites()
         End If
     End Sub
@@ -68,7 +68,7 @@ Public Class frmFavorites
         Select Case MessageBox.Show("Are you sure you want to delete all the favorites?" _
                 , "Confirm", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Case Windows.Forms.DialogResult.Yes
-                Favorites.Clear()
+                modCommon.Favorites.Clear()
                 ListFavorites()
         End Select
     End Sub

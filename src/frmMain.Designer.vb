@@ -27,6 +27,7 @@ Partial Class frmMain
         Me.ctmMain = New System.Windows.Forms.ContextMenu
         Me.mnuHome = New System.Windows.Forms.MenuItem
         Me.mnuBack = New System.Windows.Forms.MenuItem
+        Me.mnuHistory = New System.Windows.Forms.MenuItem
         Me.mnuRefresh = New System.Windows.Forms.MenuItem
         Me.mnuAddToFavorites = New System.Windows.Forms.MenuItem
         Me.mnuFavorites = New System.Windows.Forms.MenuItem
@@ -73,6 +74,7 @@ Partial Class frmMain
         '
         Me.ctmMain.MenuItems.Add(Me.mnuHome)
         Me.ctmMain.MenuItems.Add(Me.mnuBack)
+        Me.ctmMain.MenuItems.Add(Me.mnuHistory)
         Me.ctmMain.MenuItems.Add(Me.mnuRefresh)
         Me.ctmMain.MenuItems.Add(Me.mnuAddToFavorites)
         Me.ctmMain.MenuItems.Add(Me.mnuFavorites)
@@ -90,6 +92,10 @@ Partial Class frmMain
         'mnuBack
         '
         Me.mnuBack.Text = "Back"
+        '
+        'mnuHistory
+        '
+        Me.mnuHistory.Text = "History"
         '
         'mnuRefresh
         '
@@ -212,5 +218,6 @@ Partial Class frmMain
     Friend WithEvents mnuButton2 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuAddToFavorites As System.Windows.Forms.MenuItem
     Friend WithEvents mnuBack As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHistory As System.Windows.Forms.MenuItem
 
 End Class

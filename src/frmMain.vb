@@ -18,6 +18,10 @@ Partial Public Class frmMain
     Const CHAR_HEIGHT As Integer = 11
     Const MAX_HISTORY As Integer = 10
     ''' <summary>
+    ''' A drag shorter than three character cells both ways is a tap, left to the Click handler.
+    ''' </summary>
+    Const SWIPE_CELLS As Integer = 3
+    ''' <summary>
     ''' Entries have the form "page-subpage", newest first, and there are never more than
     ''' MAX_HISTORY of them after AddToHistory returns.
     ''' </summary>
@@ -179,6 +183,44 @@ Partial Public Class frmMain
                 mnuAddToFavorites_Click(sender, e) 'Add page to favorites
         End Select
     End Sub
+    Private Sub picPage_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        'Start of a swipe
+        If e.Button = MouseButtons.Left Then
+            blMouseDown = True
+            ptStart = New Point(e.X, e.Y)
+        End If
+    End Sub
+    Private Sub picPage_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+        'End of a swipe: navigate the way the arrow keys do
+        If blMouseDown Then
+            ptEnd = New Point(e.X, e.Y)
+            blMouseDown = False
+            Select Case getDirection()
+                Case Direction.RightToLeft
+                    mnuNextPage_Click(Nothing, EventArgs.Empty)
+                Case Direction.LeftToRight
+                    mnuPreviousPage_Click(Nothing, EventArgs.Empty)
+                Case Direction.BottomToTop
+                    mnuNextSubPage_Click(Nothing, EventArgs.Empty)
+                Case Direction.TopToBottom
+                    mnuPreviousSubPage_Click(Nothing, EventArgs.Empty)
+            End Select
+        End If
+    End Sub
+    ''' <summary>
+    ''' The longer of the horizontal and the vertical movement from ptStart to ptEnd decides.
+    ''' </summary>
+    Private Function getDirection() As Direction
+        Dim intX As Integer = ptEnd.X - ptStart.X
+        Dim intY As Integer = ptEnd.Y - ptStart.Y
+        If Math.Abs(intX) >= Math.Abs(intY) Then
+            If Math.Abs(intX) < SWIPE_CELLS * CHAR_WIDTH Then Return Direction.None
+            Return IIf(intX > 0, Direction.LeftToRight, Direction.RightToLeft)
+        Else
+            If Math.Abs(intY) < SWIPE_CELLS * CHAR_HEIGHT Then Return Direction.None
+            Return IIf(intY > 0, Direction.TopToBottom, Direction.BottomToTop)
+        End If
+    End Function
 
 
     Private Sub TeletekstViewer_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs)
@@ -313,6 +355,12 @@ Partial Public Class frmMain
             'Actualise the backEnabled property
             mnuBack.Enabled = lstHistory.Count > 0
         End If
+    End Sub
+    Private Sub mnuHistory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHistory.Click
+        'Show the pages visited, newest first
+        Dim frm As New frmHistory
+        frm.lstHistory.Items.AddRange(lstHistory.ToArray)
+        frm.ShowDialog()
     End Sub
     Private Sub mnuRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRefresh.Click
         'Reload the screen
