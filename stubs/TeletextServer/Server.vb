@@ -92,17 +92,16 @@ Public Module Server
         Dim astrRows As String() = File.ReadAllLines(strFile)
         Dim intCount As Integer = (astrRows.Length + SUBPAGE_ROWS - 1) \ SUBPAGE_ROWS
 
-        Select Case Source
-            Case "SVT"
-                ' All subpages in one document, every line after one space.
-                Dim sb As New StringBuilder("<html><body><pre class=""root"">")
-                For n As Integer = 1 To intCount
-                    For Each strRow As String In SubPageRows(astrRows, Page, n, intCount)
-                        sb.Append(" " & Coloured(strRow, "<span class=""{0}"">", "</span>", 1) & vbLf)
-                    Next
+        If Source = "SVT" Then
+            ' All subpages in one document, every line after one space.
+            Dim sb As New StringBuilder("<html><body><pre class=""root"">")
+            For n As Integer = 1 To intCount
+                For Each strRow As String In SubPageRows(astrRows, Page, n, intCount)
+                    sb.Append(" " & Coloured(strRow, "<span class=""{0}"">", "</span>", 1) & vbLf)
                 Next
-                Return Encoding.GetEncoding(1252).GetBytes(sb.ToString & "</pre></body></html>")
-        End Select
+            Next
+            Return Encoding.GetEncoding(1252).GetBytes(sb.ToString & "</pre></body></html>")
+        End If
 
         If SubPage < 1 OrElse SubPage > intCount Then Return Nothing
         Dim strText As String = ""
