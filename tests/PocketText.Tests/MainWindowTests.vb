@@ -118,14 +118,21 @@ Public Class MainWindowTests
         frm.mnuHome.PerformClick()
         Press(Keys.Right)
         Press(Keys.Right)
+        Assert.Equal(New Object() {"101-1", "100-1"}, HistoryListed())
+    End Sub
+
+    ''' <summary>
+    ''' What Menu > History lists, read from the dialog before it is closed.
+    ''' </summary>
+    Private Function HistoryListed() As Object()
         Dim astrListed As Object() = {}
         WhenShown(Of frmHistory)(Sub(dlg)
                                      astrListed = dlg.lstHistory.Items.Cast(Of Object).ToArray()
                                      dlg.mnuClose.PerformClick()
                                  End Sub)
         frm.mnuHistory.PerformClick()
-        Assert.Equal(New Object() {"101-1", "100-1"}, astrListed)
-    End Sub
+        Return astrListed
+    End Function
 
     <Fact>
     Public Sub History_KeepsOnlyTheTenNewestPages()
@@ -133,16 +140,9 @@ Public Class MainWindowTests
         For i As Integer = 1 To 11
             Press(Keys.Right)
         Next
-        Dim intCount As Integer = 0
-        Dim strNewest As String = ""
-        WhenShown(Of frmHistory)(Sub(dlg)
-                                     intCount = dlg.lstHistory.Items.Count
-                                     strNewest = dlg.lstHistory.Items(0)
-                                     dlg.mnuClose.PerformClick()
-                                 End Sub)
-        frm.mnuHistory.PerformClick()
-        Assert.Equal(10, intCount)
-        Assert.Equal("110-1", strNewest)
+        Dim astrListed As Object() = HistoryListed()
+        Assert.Equal(10, astrListed.Length)
+        Assert.Equal("110-1", astrListed(0))
     End Sub
 
     <Fact>
