@@ -159,10 +159,12 @@ Partial Public Class frmMain
     End Sub
     Private Sub PicPage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'Click somewhere on the screen
+        Dim Page As String = CurrentPage.Page.ToString, SubPage As String = CurrentPage.SubPage.ToString
         If getProvider.Click(picPage) Then
-            ' Click returning True means the provider now holds a new page or subpage from the
-            ' tap, so the page is reloaded at whatever values the provider reports after the call.
-            Call LoadPage(getProvider.Page, getProvider.SubPage, True)
+            ' Click returning True means the provider now holds the tapped page or subpage, so the
+            ' page shown before the tap is recorded here and the new one is loaded without recording.
+            Call AddToHistory(Page, SubPage)
+            Call LoadPage(getProvider.Page, getProvider.SubPage, False)
         End If
     End Sub
     Private Sub picPage_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPage.DoubleClick

@@ -83,6 +83,8 @@ Public Class MainWindowTests
         Cursor.Position = frm.picPage.PointToScreen(New Point(2 * 6 + 3, 8 * 11 + 5))
         Raise(frm.picPage, "OnClick", EventArgs.Empty)
         Assert.Equal(102, Shown(frm).Page)
+        frm.mnuBack.PerformClick()
+        Assert.Equal(100, Shown(frm).Page)
     End Sub
 
     <Fact>
