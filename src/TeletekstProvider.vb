@@ -385,8 +385,9 @@ Public MustInherit Class TeletekstProvider
     End Function
 
     Public Function FilterTags(ByVal Text As String) As String
-        ' Removes only tags made of letters, digits, underscores and spaces.
-        Return Regex.Replace(Text, "\|[\w ]*\|", "")
+        ' Removes tags made of letters, digits, underscores, spaces and commas, so colour names and
+        ' the r,g,b tags of ColorToString both go.
+        Return Regex.Replace(Text, "\|[\w ,]*\|", "")
     End Function
 
 End Class

@@ -7,6 +7,7 @@ Public Class frmAddFavorite
             ' fill it.
             txtPageNumber.Text = frmControl.PageNumber
         End If
+        frmControl.Dispose()
     End Sub
 
     Private Sub mnuCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCancel.Click

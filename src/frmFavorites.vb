@@ -62,6 +62,7 @@ Public Class frmFavorites
             modCommon.Favorites.Add(favorite)
             ListFavorites()
         End If
+        frmAdd.Dispose()
     End Sub
 
     Private Sub mnuRemoveAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRemoveAll.Click

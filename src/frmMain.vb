@@ -331,6 +331,7 @@ Partial Public Class frmMain
             'Cannot add next time
             mnuAddToFavorites.Enabled = False
         End If
+        frm.Dispose()
     End Sub
     Private Sub mnuHome_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHome.Click
         Dim strHome As String = modCommon.ApplicationSettings.getSetting("homepage")
@@ -363,6 +364,7 @@ Partial Public Class frmMain
         Dim frm As New frmHistory
         frm.lstHistory.Items.AddRange(lstHistory.ToArray)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
     Private Sub mnuRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRefresh.Click
         'Reload the screen
@@ -372,6 +374,7 @@ Partial Public Class frmMain
         'Show the options form
         Dim frm As New frmSettings
         Dim result As DialogResult = frm.ShowDialog
+        frm.Dispose()
         ' Reloading page 100 after OK makes getProvider read the "source" setting again, so a
         ' changed source takes effect at once.
         If result = DialogResult.OK Then
@@ -393,6 +396,7 @@ Partial Public Class frmMain
             'user entered a new pagenumber
             LoadPage(CType(frm.PageNumber, Integer), 1)
         End If
+        frm.Dispose()
     End Sub
 
     ''' <summary>
@@ -424,11 +428,13 @@ Partial Public Class frmMain
             'Load the selected favorite
             LoadPage(frm.SelectedPage, 1)
         End If
+        frm.Dispose()
     End Sub
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
         'Show about-notification
         With New frmAbout
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     ''' <summary>

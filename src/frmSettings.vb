@@ -11,6 +11,7 @@ Public Class frmSettings
         frmPageSelect.ShowDialog()
 
         lblHomepageValue.Text = frmPageSelect.PageNumber
+        frmPageSelect.Dispose()
 
     End Sub
 

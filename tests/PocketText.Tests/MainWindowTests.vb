@@ -88,6 +88,22 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub TapOnAPageNumberAfterAColourChange_LoadsThatPageFromYLE()
+        ApplicationSettings.setSetting("source", TextSources.Finish_YLE.ToString)
+        ApplicationSettings.setSetting("homepage", "102")
+        Try
+            frm.mnuHome.PerformClick()
+            ' Row 12 of page 102 reads " Back to the index: 100", with "100" in another colour.
+            Cursor.Position = frm.picPage.PointToScreen(New Point(21 * 6 + 3, 12 * 11 + 5))
+            Raise(frm.picPage, "OnClick", EventArgs.Empty)
+            Assert.Equal(100, Shown(frm).Page)
+        Finally
+            ApplicationSettings.setSetting("source", "")
+            ApplicationSettings.setSetting("homepage", "")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Swipe_NavigatesByItsDirectionAndATapDoesNot()
         frm.mnuHome.PerformClick()
         Swipe(New Point(120, 100), New Point(122, 101))
