@@ -36,7 +36,10 @@ Public Class Czech
         If strFilteredContents.Length > clickPosition Then
             Dim y As Integer = Convert.ToInt32(Math.Floor(CDec(coorPoint.Y / 11)))
             Dim x As Integer = Convert.ToInt32(Math.Floor(CDec(coorPoint.X / 6)))
-            Dim strRow As String = strFilteredContents.Split(vbLf)(y).ToString
+            Dim astrRows As String() = strFilteredContents.Split(vbLf)
+            ' A click below the last row or past the end of its row hits no page number.
+            If y >= astrRows.Length OrElse x >= astrRows(y).Length Then Return False
+            Dim strRow As String = astrRows(y).ToString
             Dim selectedChar As String = strRow.Substring(x, 1).ToString
             Dim surroundChars As String
 
@@ -51,7 +54,7 @@ Public Class Czech
                     surroundChars = strRow.Substring(x - 3)
                 End If
             Else
-                surroundChars = strRow.Substring(0, 6)
+                surroundChars = strRow.Substring(0, Math.Min(6, strRow.Length))
             End If
 
             ' The first three-digit run in the window wins. The view jumps to subpage 1 of

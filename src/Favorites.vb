@@ -170,6 +170,7 @@ Public Class Favorites
             xtw.WriteEndElement()
             xtw.Flush()
             xtw.Close()
+            Save = True
         End If
     End Function
 

@@ -166,7 +166,7 @@ Public Class Swedish_SVT
                 res = Regex.Replace(res, "</span>", "", RegexOptions.IgnoreCase)
 
 
-                res = Regex.Replace(res, "(^|[\n\r]+)([\|\w]+) ", "$2", RegexOptions.Singleline)
+                res = Regex.Replace(res, "(^|[\n\r]+)([\|\w]+) ", "$1$2", RegexOptions.Singleline)
                 'Remove extra lf at end
                 res = Regex.Replace(res, "[\n\r]$", "")
 
@@ -178,10 +178,10 @@ Public Class Swedish_SVT
                 For tmp2 As Integer = 0 To arr.Length - 1
                     Dim [line] As String = arr(tmp2)
 
-                    ' A line without any space makes Substring throw, so the whole page falls back
-                    ' to the not-found text.
+                    ' A line without any space, such as an empty one, is kept as it is.
                     Dim indexOfSpace As Integer = [line].IndexOf(" ")
-                    Dim newLine As String = [line].Substring(0, indexOfSpace) + [line].Substring(indexOfSpace + 1, [line].Length - indexOfSpace - 1)
+                    Dim newLine As String = [line]
+                    If indexOfSpace >= 0 Then newLine = [line].Substring(0, indexOfSpace) + [line].Substring(indexOfSpace + 1, [line].Length - indexOfSpace - 1)
                     newS = newS + newLine + ChrW(10)
                 Next
 

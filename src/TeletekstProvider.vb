@@ -194,7 +194,9 @@ Public MustInherit Class TeletekstProvider
             intLine = Convert.ToInt32(Decimal.Floor(CDec(ptClick.Y / CHAR_HEIGHT)))
             intChar = Convert.ToInt32(Decimal.Floor(CDec(ptClick.X / CHAR_WIDTH)))
 
-            strLine = str.Split(vbLf)(intLine).ToString
+            ' A tap below the last row finds an empty line, which holds no page number.
+            Dim astrLine As String() = str.Split(vbLf)
+            strLine = If(intLine < astrLine.Length, astrLine(intLine), "")
 
             If strLine.Length > intChar Then
                 strText = strLine.Substring(intChar, 1).ToString
@@ -278,7 +280,7 @@ Public MustInherit Class TeletekstProvider
                     If blControlCode Then
                         ' The closing | applies the collected name. Names that are not recognised
                         ' keep the current colour.
-                        ForegroundColor = New SolidBrush(ColorFromName(strColor))
+                        ForegroundColor.Color = ColorFromName(strColor)
                         strColor = ""
                         blControlCode = False
                     Else
@@ -316,6 +318,7 @@ Public MustInherit Class TeletekstProvider
         Next
 
         gx.DrawImage(CachedBitmap, 0, 0)
+        gx.Dispose()
         Return CachedBitmap
     End Function
 
@@ -329,9 +332,9 @@ Public MustInherit Class TeletekstProvider
         Dim rExRGB As Regex
         Dim rExSimpleHex As Regex
 
-        rExHex = New Regex("([\da-f]){6}", RegexOptions.IgnoreCase)
+        rExHex = New Regex("^([\da-f]){6}", RegexOptions.IgnoreCase)
         rExRGB = New Regex("[\da-f]{1,3},[\da-f]{1,3},[\da-f]{1,3}", RegexOptions.IgnoreCase)
-        rExSimpleHex = New Regex("([\da-f]){3}", RegexOptions.IgnoreCase)
+        rExSimpleHex = New Regex("^([\da-f]){3}", RegexOptions.IgnoreCase)
 
         ' Only the text before the first space is used, unless the space is the first character.
         ' Names are matched case-sensitively.

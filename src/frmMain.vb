@@ -405,20 +405,20 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub mnuPreviousSubPage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPreviousSubPage.Click
         'Load previous subpage
-        LoadPage(CurrentPage.Page, CurrentPage.SubPage - 1)
+        If mnuPreviousSubPage.Enabled Then LoadPage(CurrentPage.Page, CurrentPage.SubPage - 1)
     End Sub
     Private Sub mnuNextSubPage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNextSubPage.Click
         'Load NextSubPage
-        LoadPage(CurrentPage.Page, CurrentPage.SubPage + 1)
+        If mnuNextSubPage.Enabled Then LoadPage(CurrentPage.Page, CurrentPage.SubPage + 1)
     End Sub
 
     Private Sub mnuPreviousPage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPreviousPage.Click
         'Load PreviousPage
-        LoadPage(CurrentPage.Page - 1, 1)
+        If mnuPreviousPage.Enabled Then LoadPage(CurrentPage.Page - 1, 1)
     End Sub
     Private Sub mnuNextPage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNextPage.Click
         'Load Nextpage
-        LoadPage(CurrentPage.Page + 1, 1)
+        If mnuNextPage.Enabled Then LoadPage(CurrentPage.Page + 1, 1)
     End Sub
 
     Private Sub mnuFavorites_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFavorites.Click

@@ -93,10 +93,13 @@ Public Module Server
         Dim intCount As Integer = (astrRows.Length + SUBPAGE_ROWS - 1) \ SUBPAGE_ROWS
 
         If Source = "SVT" Then
-            ' All subpages in one document, every line after one space.
+            ' All subpages in one document, an empty line between them. Each header row starts with
+            ' the page number, as SVT's does; every other line comes after one space.
             Dim sb As New StringBuilder("<html><body><pre class=""root"">")
             For n As Integer = 1 To intCount
-                For Each strRow As String In SubPageRows(astrRows, Page, n, intCount)
+                If n > 1 Then sb.Append(vbLf)
+                sb.Append(String.Format("{0}   {1}/{2} ", Page, n, intCount).PadRight(PAGE_WIDTH) & vbLf)
+                For Each strRow As String In SubPageRows(astrRows, Page, n, intCount).Skip(1)
                     sb.Append(" " & Coloured(strRow, "<span class=""{0}"">", "</span>", 1) & vbLf)
                 Next
             Next

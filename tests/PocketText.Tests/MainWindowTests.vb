@@ -80,11 +80,21 @@ Public Class MainWindowTests
     Public Sub TapOnAPageNumber_LoadsThatPage()
         frm.mnuHome.PerformClick()
         ' Row 8 of page 100 reads " 102 Weather"; the tap is on its second digit.
-        Cursor.Position = frm.picPage.PointToScreen(New Point(2 * 6 + 3, 8 * 11 + 5))
-        Raise(frm.picPage, "OnClick", EventArgs.Empty)
+        Tap(2, 8)
         Assert.Equal(102, Shown(frm).Page)
         frm.mnuBack.PerformClick()
         Assert.Equal(100, Shown(frm).Page)
+        ' Row 24, the last one the window shows, is below the page's 24 rows.
+        Tap(0, 24)
+        Assert.Equal(100, Shown(frm).Page)
+    End Sub
+
+    ''' <summary>
+    ''' A tap on the cell at Column and Row of the page.
+    ''' </summary>
+    Private Sub Tap(ByVal Column As Integer, ByVal Row As Integer)
+        Cursor.Position = frm.picPage.PointToScreen(New Point(Column * 6 + 3, Row * 11 + 5))
+        Raise(frm.picPage, "OnClick", EventArgs.Empty)
     End Sub
 
     <Fact>
@@ -94,12 +104,23 @@ Public Class MainWindowTests
         Try
             frm.mnuHome.PerformClick()
             ' Row 12 of page 102 reads " Back to the index: 100", with "100" in another colour.
-            Cursor.Position = frm.picPage.PointToScreen(New Point(21 * 6 + 3, 12 * 11 + 5))
-            Raise(frm.picPage, "OnClick", EventArgs.Empty)
+            Tap(21, 12)
             Assert.Equal(100, Shown(frm).Page)
         Finally
             ApplicationSettings.setSetting("source", "")
             ApplicationSettings.setSetting("homepage", "")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TapBelowTheLastRow_LoadsNothingFromCzech()
+        ApplicationSettings.setSetting("source", TextSources.Czech.ToString)
+        Try
+            frm.mnuHome.PerformClick()
+            Tap(0, 24)
+            Assert.Equal(100, Shown(frm).Page)
+        Finally
+            ApplicationSettings.setSetting("source", "")
         End Try
     End Sub
 

@@ -44,6 +44,17 @@ Public Class SourceTests
     End Function
 
     <Fact>
+    Public Sub Svt_KeepsEachLineOfItsOneDocument()
+        Dim provider As New Swedish_SVT
+        provider.Page = 101
+        provider.SubPage = 1
+        provider.LoadPage()
+        ' The second subpage's header row, which starts with the page number, follows the empty
+        ' line between the first two subpages.
+        Assert.Contains(vbLf & vbLf & "101 2/3 ", provider.Contents)
+    End Sub
+
+    <Fact>
     Public Sub MissingPage_ShowsThe404TextForThatPageAndSubpage()
         For Each provider As TeletekstProvider In New TeletekstProvider() {New Dutch_NOS, New Swedish_SVT, New Finish_YLE, New Italian_RAI, New Czech}
             provider.Page = 150
