@@ -93,7 +93,7 @@ Public Class MainWindowTests
     ''' A tap on the cell at Column and Row of the page.
     ''' </summary>
     Private Sub Tap(ByVal Column As Integer, ByVal Row As Integer)
-        Cursor.Position = frm.picPage.PointToScreen(New Point(Column * 6 + 3, Row * 11 + 5))
+        Cursor.Position = frm.picPage.PointToScreen(New Point(Column * TeletekstProvider.CHAR_WIDTH + 3, Row * TeletekstProvider.CHAR_HEIGHT + 5))
         Raise(frm.picPage, "OnClick", EventArgs.Empty)
     End Sub
 
