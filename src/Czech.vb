@@ -39,8 +39,7 @@ Public Class Czech
             Dim astrRows As String() = strFilteredContents.Split(vbLf)
             ' A click below the last row or past the end of its row hits no page number.
             If y >= astrRows.Length OrElse x >= astrRows(y).Length Then Return False
-            Dim strRow As String = astrRows(y).ToString
-            Dim selectedChar As String = strRow.Substring(x, 1).ToString
+            Dim strRow As String = astrRows(y)
             Dim surroundChars As String
 
             ' The window is six characters starting three left of the click. Near the row end

@@ -102,7 +102,7 @@ Public Class Dutch_NOS
                     Else
                         ' "2/4" gives next 3 and previous 1, and "4/4" gives next 0. The last
                         ' match wins.
-                        NextSubPage = CDbl(cursubpage) + 1
+                        NextSubPage = CInt(cursubpage) + 1
                     End If
 
                     PreviousSubPage = IIf(CInt(cursubpage) > 1, CInt(cursubpage) - 1, 0)

@@ -90,8 +90,8 @@ Public Class Favorites
 
                 For Each myPage As XmlNode In myPages
                     newFavorite = New Favorite
-                    newFavorite.Name = myPage.Attributes("description").Value.ToString
-                    newFavorite.PageNr = myPage.Attributes("nr").Value.ToString
+                    newFavorite.Name = myPage.Attributes("description").Value
+                    newFavorite.PageNr = myPage.Attributes("nr").Value
                     lstFavorites.Add(newFavorite)
                 Next
             End If
@@ -149,7 +149,6 @@ Public Class Favorites
         blCollectionChanged = True
     End Function
     Public Function Save() As Boolean
-        Dim myDoc As New XmlDocument
         Dim xtw As XmlTextWriter
         Dim fvrCurrentFavorite As Favorite
 

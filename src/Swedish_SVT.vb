@@ -73,7 +73,6 @@ Public Class Swedish_SVT
 
             Try
                 Dim res As String = ""
-                Dim pagina As String
 
                 ' The page number is padded to three digits, so 5 requests 005.html. All subpages
                 ' arrive in the same document.
@@ -100,8 +99,6 @@ Public Class Swedish_SVT
                 'Do some replaces
                 Dim rg As Regex
                 Dim m As MatchCollection
-
-                Dim tmp As String
 
                 Dim total As String
                 Dim cur As String
@@ -148,7 +145,7 @@ Public Class Swedish_SVT
                         NextSubPage = 0
                     Else
                         ' For example, "02/06" gives 3.
-                        NextSubPage = CDbl(cur) + 1
+                        NextSubPage = CInt(cur) + 1
                     End If
 
                     ' For example, "01/06" gives 0 and "03/06" gives 2.

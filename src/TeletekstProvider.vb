@@ -187,7 +187,7 @@ Public MustInherit Class TeletekstProvider
         Dim str As String = FilterTags(Me.Contents)
 
         If str.Length > intIndex Then
-            Dim strLine, strNumber, strText As String
+            Dim strLine, strNumber As String
             Dim mtch As Match
             Dim rEx As Regex
 
@@ -199,8 +199,6 @@ Public MustInherit Class TeletekstProvider
             strLine = If(intLine < astrLine.Length, astrLine(intLine), "")
 
             If strLine.Length > intChar Then
-                strText = strLine.Substring(intChar, 1).ToString
-
                 ' Takes a window of up to six characters, from three before the tapped column to
                 ' two after it. For column 10 this is columns 7 to 12, so a page number is found
                 ' when any of its digits is tapped.

@@ -272,7 +272,7 @@ Partial Public Class frmMain
         ' previous and 899 has no next.
         CurrentPage.SubPage = SubPage
         'Store the new page-image
-        picPage.Image = CType(CurrentPage.LoadPage, Image)
+        picPage.Image = CurrentPage.LoadPage
         'Previous page enabled ?
         mnuPreviousPage.Enabled = (CurrentPage.Page > 100 AndAlso CurrentPage.Page < 900)
         'Previous subpage enabled ?

@@ -49,7 +49,7 @@ Public Class frmSettings
 
         'set source setting.
         If ApplicationSettings.getSetting("source") <> "" Then
-            cboCountry.SelectedValue = ApplicationSettings.getSetting("source").ToString
+            cboCountry.SelectedValue = ApplicationSettings.getSetting("source")
         Else
             ' Used when nothing is stored; matched against the Value column, which holds member
             ' names.
