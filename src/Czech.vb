@@ -17,7 +17,7 @@ Public Class Czech
     End Property
 
     Public Sub New()
-        Me.ScreenSize = New Size(240, 269)
+        Me.ScreenSize = New Size(SCREEN_WIDTH, 269)
     End Sub
 
     ''' <summary>
@@ -27,15 +27,15 @@ Public Class Czech
     ''' </summary>
     Public Overrides Function Click(ByRef Page As System.Windows.Forms.PictureBox) As Boolean
         Dim coorPoint As Point = Page.PointToClient(Control.MousePosition)
-        Dim clickPosition As Integer = Convert.ToInt32(Math.Floor(CDec(coorPoint.X / 6)) + (Math.Floor(CDec(coorPoint.Y / 11)) * 39))
+        Dim clickPosition As Integer = Convert.ToInt32(Math.Floor(CDec(coorPoint.X / CHAR_WIDTH)) + (Math.Floor(CDec(coorPoint.Y / CHAR_HEIGHT)) * PAGE_COLS))
 
         Dim ret As Boolean = False
         Dim strFilteredContents As String = FilterTags(Me.Contents)
         ' The bound is checked against the whole filtered text, line feeds included. When the
         ' check fails, the function ends without a Return and yields False.
         If strFilteredContents.Length > clickPosition Then
-            Dim y As Integer = Convert.ToInt32(Math.Floor(CDec(coorPoint.Y / 11)))
-            Dim x As Integer = Convert.ToInt32(Math.Floor(CDec(coorPoint.X / 6)))
+            Dim y As Integer = Convert.ToInt32(Math.Floor(CDec(coorPoint.Y / CHAR_HEIGHT)))
+            Dim x As Integer = Convert.ToInt32(Math.Floor(CDec(coorPoint.X / CHAR_WIDTH)))
             Dim astrRows As String() = strFilteredContents.Split(vbLf)
             ' A click below the last row or past the end of its row hits no page number.
             If y >= astrRows.Length OrElse x >= astrRows(y).Length Then Return False

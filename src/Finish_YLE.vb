@@ -13,7 +13,7 @@ Public Class Finish_YLE
     End Property
 
     Public Sub New()
-        Me.ScreenSize = New Size(240, 269)
+        Me.ScreenSize = New Size(SCREEN_WIDTH, 269)
     End Sub
 
     Public Overrides Function LoadPage() As Bitmap

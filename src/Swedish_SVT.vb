@@ -17,7 +17,7 @@ Public Class Swedish_SVT
     End Property
 
     Sub New()
-        ScreenSize = New Size(240, 269)
+        ScreenSize = New Size(SCREEN_WIDTH, 269)
 
     End Sub
 
