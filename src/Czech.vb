@@ -22,11 +22,10 @@ Public Class Czech
 
     ''' <summary>
     ''' The click is mapped to a character cell 6 px wide and 11 px high, on rows of 39 cells.
-    ''' Point (130, 50) is column 21, row 4, position 177. Page here is the PictureBox, while
-    ''' Me.Page is the teletext page number.
+    ''' Point (130, 50) is column 21, row 4, position 177.
     ''' </summary>
-    Public Overrides Function Click(ByRef Page As System.Windows.Forms.PictureBox) As Boolean
-        Dim coorPoint As Point = Page.PointToClient(Control.MousePosition)
+    Public Overrides Function Click(ByRef picPage As System.Windows.Forms.PictureBox) As Boolean
+        Dim coorPoint As Point = picPage.PointToClient(Control.MousePosition)
         Dim clickPosition As Integer = Convert.ToInt32(Math.Floor(CDec(coorPoint.X / CHAR_WIDTH)) + (Math.Floor(CDec(coorPoint.Y / CHAR_HEIGHT)) * PAGE_COLS))
 
         Dim ret As Boolean = False
@@ -61,7 +60,7 @@ Public Class Czech
             Dim oRegex As Regex = New Regex("(\d{3})")
             Dim oMatch As Match = oRegex.Match(surroundChars)
             If oMatch.Success Then
-                Page.Invalidate()
+                picPage.Invalidate()
                 Me.Page = Convert.ToInt32(oMatch.Groups(1).Value)
                 Me.SubPage = 1
                 Return True
@@ -101,7 +100,7 @@ Public Class Czech
         ElseIf Page > 899 Then
             Contents = WelcomeText
         Else
-            Dim responseStream As WebResponse = Nothing
+            Dim response As WebResponse = Nothing
             Try
                 Dim html As String = ""
                 Dim strURL As String
@@ -122,18 +121,18 @@ Public Class Czech
                    "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.1; .NET CLR 1.1.4322)"
                 myHttpWebRequest.Headers.Set("Accept-Language", "nl")
 
-                responseStream = myHttpWebRequest.GetResponse
+                response = myHttpWebRequest.GetResponse
                 ' The response is decoded as windows-1250. The subpage marker below must match
                 ' the text in this decoding.
-                Dim teletextStream As StreamReader = New StreamReader(responseStream.GetResponseStream, Encoding.GetEncoding("windows-1250"))
+                Dim teletextStream As StreamReader = New StreamReader(response.GetResponseStream, Encoding.GetEncoding("windows-1250"))
 
                 Dim pagebuffer(1024) As Char
-                Dim totalbytesread As Integer = teletextStream.Read(pagebuffer, 0, pagebuffer.Length)
-                While totalbytesread > 0
-                    html += New String(pagebuffer, 0, totalbytesread)
-                    totalbytesread = teletextStream.Read(pagebuffer, 0, pagebuffer.Length)
+                Dim charsread As Integer = teletextStream.Read(pagebuffer, 0, pagebuffer.Length)
+                While charsread > 0
+                    html += New String(pagebuffer, 0, charsread)
+                    charsread = teletextStream.Read(pagebuffer, 0, pagebuffer.Length)
                 End While
-                responseStream.Close()
+                response.Close()
 
                 Dim oRegex As Regex
 
@@ -199,7 +198,7 @@ Public Class Czech
                 Contents = getPageNotFoundText(Page, SubPage)
                 bResult = False
             Finally
-                If Not responseStream Is Nothing Then responseStream.Close()
+                If Not response Is Nothing Then response.Close()
             End Try
             Return bResult
         End If

@@ -123,19 +123,19 @@ Public Class Favorites
     ''' Matches on the ToString text, such as "101 - News", and removes only the first match.
     ''' </summary>
     Public Function Remove(ByVal Favorite As String) As Boolean
-        Dim blEnh As Boolean = False
+        Dim blFound As Boolean = False
         Dim fvrCurrentFavorite As Favorite
 
         fvrCurrentFavorite = New Favorite
 
         For Each fvrCurrentFavorite In lstFavorites
             If fvrCurrentFavorite.ToString.Equals(Favorite) Then
-                blEnh = True
+                blFound = True
                 Exit For
             End If
         Next
 
-        If blEnh Then
+        If blFound Then
             lstFavorites.Remove(fvrCurrentFavorite)
             blCollectionChanged = True
             Return True

@@ -52,7 +52,7 @@ Public Class Italian_RAI
         ElseIf Page > 899 Then
             Contents = WelcomeText
         Else
-            Dim responseStream As WebResponse = Nothing
+            Dim response As WebResponse = Nothing
             Try
                 Dim html As String = ""
                 Dim strURL As String
@@ -75,18 +75,18 @@ Public Class Italian_RAI
                    "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.1; .NET CLR 1.1.4322)"
                 myHttpWebRequest.Headers.Set("Accept-Language", "nl")
 
-                responseStream = myHttpWebRequest.GetResponse
-                Dim teletextStream As StreamReader = New StreamReader(responseStream.GetResponseStream, Encoding.UTF8)
+                response = myHttpWebRequest.GetResponse
+                Dim teletextStream As StreamReader = New StreamReader(response.GetResponseStream, Encoding.UTF8)
 
                 ' An array bound of 1024 gives a 1025-char buffer. The loop ends when Read
                 ' returns 0.
                 Dim pagebuffer(1024) As Char
-                Dim totalbytesread As Integer = teletextStream.Read(pagebuffer, 0, pagebuffer.Length)
-                While totalbytesread > 0
-                    html += New String(pagebuffer, 0, totalbytesread)
-                    totalbytesread = teletextStream.Read(pagebuffer, 0, pagebuffer.Length)
+                Dim charsread As Integer = teletextStream.Read(pagebuffer, 0, pagebuffer.Length)
+                While charsread > 0
+                    html += New String(pagebuffer, 0, charsread)
+                    charsread = teletextStream.Read(pagebuffer, 0, pagebuffer.Length)
                 End While
-                responseStream.Close()
+                response.Close()
 
                 Dim oRegex As Regex
 
@@ -143,7 +143,7 @@ Public Class Italian_RAI
                 Contents = getPageNotFoundText(Page, SubPage)
                 bResult = False
             Finally
-                If Not responseStream Is Nothing Then responseStream.Close()
+                If Not response Is Nothing Then response.Close()
             End Try
             Return bResult
         End If

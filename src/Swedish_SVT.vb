@@ -85,12 +85,12 @@ Public Class Swedish_SVT
 
                 ' Decoded as windows-1252 whatever the response header says.
                 Dim sr As New StreamReader(response.GetResponseStream(), Encoding.GetEncoding("windows-1252"))
-                Dim rbp(1024) As [Char]
-                Dim tmpint As Integer = sr.Read(rbp, 0, rbp.Length)
+                Dim pagebuffer(1024) As [Char]
+                Dim charsread As Integer = sr.Read(pagebuffer, 0, pagebuffer.Length)
 
-                While tmpint > 0
-                    res += New [String](rbp, 0, tmpint)
-                    tmpint = sr.Read(rbp, 0, rbp.Length)
+                While charsread > 0
+                    res += New [String](pagebuffer, 0, charsread)
+                    charsread = sr.Read(pagebuffer, 0, pagebuffer.Length)
                 End While
 
                 response.Close()
@@ -172,8 +172,8 @@ Public Class Swedish_SVT
 
                 Dim newS As String = ""
 
-                For tmp2 As Integer = 0 To arr.Length - 1
-                    Dim [line] As String = arr(tmp2)
+                For lineIndex As Integer = 0 To arr.Length - 1
+                    Dim [line] As String = arr(lineIndex)
 
                     ' A line without any space, such as an empty one, is kept as it is.
                     Dim indexOfSpace As Integer = [line].IndexOf(" ")

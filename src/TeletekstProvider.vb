@@ -172,10 +172,10 @@ Public MustInherit Class TeletekstProvider
     ''' Reads Control.MousePosition when called rather than taking an event argument, so it must run
     ''' while the tap position is still current.
     ''' </summary>
-    Public Overridable Function Click(ByRef Page As PictureBox) As Boolean
+    Public Overridable Function Click(ByRef picPage As PictureBox) As Boolean
         Dim intIndex As Integer
         Dim intChar, intLine As Integer
-        Dim ptClick As Point = Page.PointToClient(Control.MousePosition)
+        Dim ptClick As Point = picPage.PointToClient(Control.MousePosition)
 
         ' Tap at (20, 25) gives column 3 and row 2, so index 3 + 2 * 39 = 81. This is checked
         ' against the length of the text with its tags removed.
@@ -220,7 +220,7 @@ Public MustInherit Class TeletekstProvider
                 If mtch.Success Then
                     ' Repaints the box and resets SubPage to 1, because a new page always starts
                     ' at its first subpage.
-                    Page.Invalidate()
+                    picPage.Invalidate()
                     Me.Page = Convert.ToInt32(mtch.Groups.Item(1).Value)
                     Me.SubPage = 1
                     Return True
