@@ -126,8 +126,6 @@ Public Class Favorites
         Dim blFound As Boolean = False
         Dim fvrCurrentFavorite As Favorite
 
-        fvrCurrentFavorite = New Favorite
-
         For Each fvrCurrentFavorite In lstFavorites
             If fvrCurrentFavorite.ToString.Equals(Favorite) Then
                 blFound = True
